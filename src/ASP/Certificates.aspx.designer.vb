@@ -1,6 +1,7 @@
 Namespace ASP
 Public Class emr_certificates_aspx
     Inherits Global.Certificates
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Private Shared __initialized As Boolean
 
