@@ -25,7 +25,7 @@ install_packages() {
 start_database() {
     local cluster
     cluster=$(pg_lsclusters -h | awk 'NR==1 {print $1 " " $2}')
-    pg_ctlcluster $cluster start 2>/dev/null || true
+    pg_ctlcluster $cluster start >/dev/null 2>&1 || true
     until su postgres -c "psql -qAtc 'select 1'" >/dev/null 2>&1; do sleep 1; done
     su postgres -c "psql -qv ON_ERROR_STOP=1" <<'SQL'
 SELECT 'CREATE ROLE certificates LOGIN PASSWORD ''certificates'''
@@ -34,7 +34,7 @@ SQL
     local exists
     exists=$(su postgres -c "psql -qAtc \"SELECT 1 FROM pg_database WHERE datname = 'certificates'\"")
     if [ $# -gt 0 ] || [ -z "$exists" ]; then
-        su postgres -c "psql -qc 'DROP DATABASE IF EXISTS certificates' -c 'CREATE DATABASE certificates OWNER certificates'"
+        su postgres -c "psql -qc 'DROP DATABASE IF EXISTS certificates WITH (FORCE)' -c 'CREATE DATABASE certificates OWNER certificates'"
         for f in src/Sql/schema.sql "$@"; do
             PGPASSWORD=certificates psql -q -v ON_ERROR_STOP=1 -h 127.0.0.1 -U certificates -d certificates -f "$f"
         done

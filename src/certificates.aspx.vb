@@ -332,6 +332,7 @@ Public Class Certificates
             _CertificateDto.Certificate = ckCertificateContent.Text.Trim
             If Not _genFun.ConvertToDate(txtCertificateDate.Value.Trim, CertificateDate) Then
                 RunScript("ShowError('Error','Invalid date.');")
+                Return False
             End If
             _CertificateDto.CertificateDate = CertificateDate
             _CertificateDto.DoctorCode = Request.QueryString("DoCode")

@@ -12,7 +12,7 @@ INSERT INTO certificatetemplate (templatename, template, docode, deptcode) VALUE
     ('Medical Leave Certificate', '<p>[PatientName] needs rest.</p>', NULL, 'GEN'),
     ('Referral Note', '<p>Refer [PatientName].</p>', 'D02', NULL),
     ('Plaster Care', '<p>Plaster care for [PatientName].</p>', NULL, 'ORTHO');
-INSERT INTO patient VALUES ('P1001', 'MEERA NAIR', 'F', current_date - interval '30 years 2 months 5 days', 'Married', 'Teacher',
+INSERT INTO patient VALUES ('P1001', 'MEERA NAIR', 'F', date_trunc('month', current_date) - interval '30 years 2 months', 'Married', 'Teacher',
     'Hindu', '+91 98470 12345', 'meera@example.test', '14 LAKE VIEW', 'MG ROAD', 'ERNAKULAM', 'Indian');
 INSERT INTO insurance VALUES ('INS1', 'P1001', 'Star Health', 'SH-77', 'Family Floater', current_date - 100, current_date + 265, true),
     ('INS2', 'P1001', 'Old Assure', 'OA-12', 'Basic', '2020-01-01', '2021-01-01', true),
