@@ -15,7 +15,7 @@ Public Class SignIn
 
     Public Sub ProcessRequest(context As HttpContext) Implements IHttpHandler.ProcessRequest
         Dim returnUrl As String = context.Request("ReturnUrl")
-        If returnUrl Is Nothing OrElse Not returnUrl.StartsWith("/") Then returnUrl = "/"
+        If String.IsNullOrEmpty(returnUrl) Then returnUrl = "/"
         If context.Request.HttpMethod = "POST" Then
             context.Session("HoCode") = context.Request.Form("HoCode")
             context.Session("UserCode") = context.Request.Form("UserCode")
