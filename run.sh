@@ -9,7 +9,6 @@ PORT=${PORT:-8080}
 FCGI_PORT=${FCGI_PORT:-9000}
 SITE=$PWD/src
 RUN=/tmp/certificates-site
-export MONO_IOMAP=all
 
 install_packages() {
     local need=""
