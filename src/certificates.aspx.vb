@@ -297,6 +297,8 @@ Public Class Certificates
             ckCertificateContent.Text = strTemplate
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod.Name & " , Exception: " & ex.Message & " Exception Path : " & Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            ckCertificateContent.Text = ""
+            RunScript("ShowError('Error','Failed to Load Certificate.');")
         Finally
             RunScript("SetDatatable();")
         End Try
@@ -437,6 +439,7 @@ Public Class Certificates
                     'btnDelete rights
                     If CheckDeleteRights() Then
                         btnDelete.Visible = True
+                        hdnCertificateId.Value = _FillCertificate.Rows(0)("LogId")
                     Else
                         btnDelete.Visible = False
                     End If
@@ -511,10 +514,15 @@ Public Class Certificates
                 'btnDelete rights
                 If CheckDeleteRights() Then
                     btnDelete.Visible = True
+                    hdnCertificateId.Value = _FillCertificate.Rows(0)("LogId")
                 Else
                     btnDelete.Visible = False
                 End If
-                cmbCertificateName.SelectedValue = _FillCertificate.Rows(0)("CTID")
+                If cmbCertificateName.Items.FindByValue(_FillCertificate.Rows(0)("CTID").ToString) IsNot Nothing Then
+                    cmbCertificateName.SelectedValue = _FillCertificate.Rows(0)("CTID")
+                Else
+                    cmbCertificateName.SelectedValue = "0"
+                End If
             Else
                 cmbCertificateName.SelectedValue = "0"
             End If

@@ -1,7 +1,7 @@
 Imports System.Globalization
 
 ' The page's jobs, driven over HTTP on the site that run.sh starts with tests/data.sql; U1 holds every
-' certificate right in hospital H1, U2 none. Tests in one class run one at a time.
+' certificate right in hospital H1, U2 none, U3 only delete. Tests in one class run one at a time.
 Public Class CertificatesPageTests
     Private Shared ReadOnly Today As String = DateTime.Today.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
 
@@ -154,6 +154,14 @@ Public Class CertificatesPageTests
         Assert.DoesNotContain(logId, client.LogIds)
         client.PostBack("btnFetchData", "hdnSelLogId", logId)
         Assert.Equal("", client.Fields("ckCertificateContent"))
+
+        ' One who may delete but not print or email deletes the certificate he opened.
+        logId = client.SaveFrom("Fitness Certificate")
+        Dim clerk = PageClient.SignedIn("U3")
+        clerk.PostBack("btnFetchData", "hdnSelLogId", logId)
+        clerk.PostBack("btnDelete")
+        client.PostBack("btnRetrieve")
+        Assert.DoesNotContain(logId, client.LogIds)
     End Sub
 
     <Fact>

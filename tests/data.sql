@@ -1,9 +1,9 @@
--- Test data: one hospital, a user with every certificate right and one with none, doctors in two
+-- Test data: one hospital, a user with every certificate right, one with none and one who may only delete, doctors in two
 -- departments, templates of both types, and a patient with a visit, insurances, diagnoses and prescriptions.
 INSERT INTO hospital VALUES ('H1', 'City Care Hospital', '12 Park Road', 'Central', 'Kochi', 'Kerala', 'info@citycare.test', 'Y');
-INSERT INTO appuser VALUES ('U1', 'Anna Admin'), ('U2', 'Nora Nurse');
+INSERT INTO appuser VALUES ('U1', 'Anna Admin'), ('U2', 'Nora Nurse'), ('U3', 'Dora Clerk');
 INSERT INTO usermenu VALUES ('H1', 'U1', 'CERTPRINTRIGHT'), ('H1', 'U1', 'CERTEMAILRIGHT'),
-    ('H1', 'U1', 'DELETECERTIFICATESENTRY'), ('H1', 'U1', 'CERTMANAGETEMPLATE');
+    ('H1', 'U1', 'DELETECERTIFICATESENTRY'), ('H1', 'U1', 'CERTMANAGETEMPLATE'), ('H1', 'U3', 'DELETECERTIFICATESENTRY');
 INSERT INTO doctor VALUES ('D01', 'Arun Menon', 'MBBS, MD', 'General Medicine', 'TCMC-1234', 'GEN'),
     ('D02', 'Bina Paul', 'MBBS', 'General Medicine', 'TCMC-5678', 'GEN'),
     ('D03', 'Carl Dsouza', 'MS Ortho', 'Orthopaedics', 'TCMC-9012', 'ORTHO');
