@@ -351,11 +351,11 @@ Public Class emr_certificates_aspx
         ctrl.SetStaticString(0, vbCrLf & "                                <tr class=""ItemTr"" data-Logid=""")
         ctrl.SetStaticString(1, """>" & vbCrLf & "                                    <td>" & vbCrLf & "                                        ")
         ctrl.SetStaticString(2, vbCrLf & "                                        ")
-        AddHandler ctrl.DataBinding, AddressOf Me.__DataBind__control9
+        AddHandler ctrl.DataBinding, AddressOf Me.__DataBinding__control9
         Return ctrl
     End Function
 
-    Public Sub __DataBind__control9(ByVal sender As Object, ByVal e As System.EventArgs)
+    Public Sub __DataBinding__control9(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim target As System.Web.UI.DataBoundLiteralControl = CType(sender, System.Web.UI.DataBoundLiteralControl)
         Dim Container As System.Web.UI.WebControls.RepeaterItem = CType(target.BindingContainer, System.Web.UI.WebControls.RepeaterItem)
         target.SetDataBoundString(0, System.Convert.ToString(Container.DataItem("LogId"), System.Globalization.CultureInfo.CurrentCulture))
@@ -387,11 +387,11 @@ Public Class emr_certificates_aspx
         ctrl.SetStaticString(2, vbCrLf & "                                    </td>" & vbCrLf & "                                    <td>" & vbCrLf & "                                       Dr. ")
         ctrl.SetStaticString(3, vbCrLf & "                                    </td>" & vbCrLf & "                                    <td>" & vbCrLf & "                                        ")
         ctrl.SetStaticString(4, vbCrLf & "                                    </td>" & vbCrLf & "                                    <td>" & vbCrLf & "                                        ")
-        AddHandler ctrl.DataBinding, AddressOf Me.__DataBind__control11
+        AddHandler ctrl.DataBinding, AddressOf Me.__DataBinding__control11
         Return ctrl
     End Function
 
-    Public Sub __DataBind__control11(ByVal sender As Object, ByVal e As System.EventArgs)
+    Public Sub __DataBinding__control11(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim target As System.Web.UI.DataBoundLiteralControl = CType(sender, System.Web.UI.DataBoundLiteralControl)
         Dim Container As System.Web.UI.WebControls.RepeaterItem = CType(target.BindingContainer, System.Web.UI.WebControls.RepeaterItem)
         target.SetDataBoundString(0, System.Convert.ToString(Container.DataItem("CertificateName"), System.Globalization.CultureInfo.CurrentCulture))
